@@ -461,12 +461,15 @@ Public Class form_Recarga
         Dim page As PdfPage = doc.AddPage()
         Dim gfx As XGraphics = XGraphics.FromPdfPage(page)
 
+        ' On Linux PDFsharp finds no font by itself; the package's fallback resolver is set once.
+        If PdfSharp.Fonts.GlobalFontSettings.FallbackFontResolver Is Nothing Then PdfSharp.Fonts.GlobalFontSettings.FallbackFontResolver = New PdfSharp.Snippets.Font.FailsafeFontResolver()
+
         ' The names do not give the sizes: font11b and font9 are 14 point, font11a is 11 bold, and
         ' font10r is 9 regular.
-        Dim font11b As New XFont("Lucida Sans Console", 14, XFontStyle.Bold)
-        Dim font11a As New XFont("Lucida Sans Console", 11, XFontStyle.Bold)
-        Dim font9 As New XFont("Lucida Sans Console", 14, XFontStyle.Regular)
-        Dim font10r As New XFont("Lucida Sans Console", 9, XFontStyle.Regular)
+        Dim font11b As New XFont("Lucida Sans Console", 14, XFontStyleEx.Bold)
+        Dim font11a As New XFont("Lucida Sans Console", 11, XFontStyleEx.Bold)
+        Dim font9 As New XFont("Lucida Sans Console", 14, XFontStyleEx.Regular)
+        Dim font10r As New XFont("Lucida Sans Console", 9, XFontStyleEx.Regular)
         Dim tf As New XTextFormatter(gfx)
         Dim logo As XImage
 
@@ -474,7 +477,10 @@ Public Class form_Recarga
 
         page.Size = PageSize.Letter
 
-        logo = XImage.FromGdiPlusImage(My.Resources.logo)
+        Dim logoPng As New MemoryStream()
+        My.Resources.logo.Save(logoPng, Imaging.ImageFormat.Png)
+        logoPng.Position = 0
+        logo = XImage.FromStream(logoPng)
 
         ' Each box starts at a fixed offset and spans the full page, so text wraps only at the
         ' page edge. The package text at y = 160 has 40 points before the status line at y = 200.
