@@ -768,7 +768,9 @@ Public Class form_Recarga
 
     Private Sub txbRecTelefono_TextChanged(sender As Object, e As EventArgs) Handles txbRecTelefono.TextChanged
         Try
-            If txbRecTelefono.Text.Length = 10 Then
+            ' Under Mono, Text gives the displayed text, literals included, while TextChanged runs,
+            ' so both handlers read the mask's own state.
+            If txbRecTelefono.MaskCompleted Then
                 val1 = True
             Else
                 val1 = False
@@ -792,7 +794,7 @@ Public Class form_Recarga
     ''' </summary>
     Private Sub txbRecConfirmacion_TextChanged(sender As Object, e As EventArgs) Handles txbRecConfirmacion.TextChanged
         Try
-            If txbRecConfirmacion.Text.Length = 10 And txbRecConfirmacion.Text = txbRecTelefono.Text Then
+            If txbRecConfirmacion.MaskCompleted And txbRecConfirmacion.MaskedTextProvider.ToString(False, False) = txbRecTelefono.MaskedTextProvider.ToString(False, False) Then
                 val2 = True
             Else
                 val2 = False
