@@ -84,6 +84,12 @@ Public Class RecargaTests
         form_Recarga._obtenerSaldo(usuario, passwd)
     End Sub
 
+    ' A sale made outside the screen, as another till of the same account would; returns its folio.
+    Shared Function VenderAparte(telefono As String, carrier As String, monto As Integer) As String
+        Dim respuesta = New WebService.ApplicationServicesPortTypeClient().RecargaEWSandroid("<Recarga><Usuario>vendedor</Usuario><Passwd>1234</Passwd><Telefono>" & telefono & "</Telefono><Carrier>" & carrier & "</Carrier><Monto>" & monto & "</Monto></Recarga>")
+        Return XElement.Parse(respuesta).Descendants("Folio").Single().Value
+    End Function
+
     Shared Sub Elegir(compania As Integer, monto As Integer, telefono As String, confirmacion As String)
         Dim f = Recarga()
         f.cbxRecCompania.SelectedIndex = compania
@@ -125,8 +131,7 @@ Public Class RecargaTests
         EnUi(Sub()
                  Entrar("vendedor", "1234")
                  Dim antes = Recarga().txbSaldo.Text
-                 Dim cliente As New WebService.ApplicationServicesPortTypeClient
-                 cliente.RecargaEWSandroid("<Recarga><Usuario>vendedor</Usuario><Passwd>1234</Passwd><Telefono>" & NumeroNuevo() & "</Telefono><Carrier>Telcel</Carrier><Monto>10</Monto></Recarga>")
+                 VenderAparte(NumeroNuevo(), "Telcel", 10)
                  Recarga().btnActualizarSaldo.PerformClick()
                  Assert.NotEqual(antes, Recarga().txbSaldo.Text)
                  Assert.Equal(Saldo("vendedor").ToString("0.00", Globalization.CultureInfo.InvariantCulture), Recarga().txbSaldo.Text)
@@ -198,10 +203,9 @@ Public Class RecargaTests
     Sub VentasSeFiltranPorFechaHoraYNumero()
         EnUi(Sub()
                  Entrar("vendedor", "1234")
-                 Dim cliente As New WebService.ApplicationServicesPortTypeClient
                  Dim numeros = {NumeroNuevo(), NumeroNuevo()}
                  For Each numero In numeros
-                     cliente.RecargaEWSandroid("<Recarga><Usuario>vendedor</Usuario><Passwd>1234</Passwd><Telefono>" & numero & "</Telefono><Carrier>Movistar</Carrier><Monto>20</Monto></Recarga>")
+                     VenderAparte(numero, "Movistar", 20)
                  Next
                  Dim f = Recarga()
                  f.tbcRecarga.SelectedTab = f.tabVentas
@@ -237,8 +241,7 @@ Public Class RecargaTests
         EnUi(Sub()
                  Entrar("vendedor", "1234")
                  Dim numero = NumeroNuevo()
-                 Dim cliente As New WebService.ApplicationServicesPortTypeClient
-                 Dim folio = XElement.Parse(cliente.RecargaEWSandroid("<Recarga><Usuario>vendedor</Usuario><Passwd>1234</Passwd><Telefono>" & numero & "</Telefono><Carrier>Unefon</Carrier><Monto>30</Monto></Recarga>")).Descendants("Folio").Single().Value
+                 Dim folio = VenderAparte(numero, "Unefon", 30)
                  Dim f = Recarga()
                  f.tbcRecarga.SelectedTab = f.tabVentas
                  f.txbVenDN.Text = numero
