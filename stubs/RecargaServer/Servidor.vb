@@ -88,7 +88,7 @@ Public Module Servidor
 
             Case "getVenta"
                 Dim desde = If(datos.<Hora>.Value = "", TimeSpan.Zero, TimeSpan.Parse(datos.<Hora>.Value, Inv))
-                Dim ventas = From v In cuenta.<Venta>
+                Dim ventas = (From v In cuenta.<Venta>
                              Let hora = Date.Parse(v.@Fecha, Inv)
                              Where hora.ToString("yyyy-MM-dd") = datos.<Fecha>.Value AndAlso hora.TimeOfDay >= desde AndAlso
                                    (datos.<Numero>.Value = "" OrElse v.@Telefono = datos.<Numero>.Value)
@@ -98,8 +98,8 @@ Public Module Servidor
                                         <Monto><%= v.@Monto %></Monto>
                                         <Carrier><%= v.@Carrier %></Carrier>
                                         <Autorizacion><%= v.@Folio %></Autorizacion>
-                                    </Venta>
-                Return <Recarga><Respuesta><Total><%= ventas.Count() %></Total></Respuesta><%= ventas %></Recarga>
+                                    </Venta>).ToList()
+                Return <Recarga><Respuesta><Total><%= ventas.Count %></Total></Respuesta><%= ventas %></Recarga>
         End Select
         Return Fallo("Operación desconocida")
     End Function
