@@ -108,6 +108,7 @@ Partial Class form_Recarga
         Me.txbVenDN.AllowPromptAsInput = False
         Me.txbVenDN.CutCopyMaskFormat = System.Windows.Forms.MaskFormat.ExcludePromptAndLiterals
         Me.txbVenDN.Font = New System.Drawing.Font("Lucida Sans Unicode", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txbVenDN.ForeColor = System.Drawing.SystemColors.WindowText
         Me.txbVenDN.HidePromptOnLeave = True
         Me.txbVenDN.InsertKeyMode = System.Windows.Forms.InsertKeyMode.Insert
         Me.txbVenDN.Location = New System.Drawing.Point(340, 13)
@@ -224,6 +225,7 @@ Partial Class form_Recarga
         Me.txbRecConfirmacion.AllowPromptAsInput = False
         Me.txbRecConfirmacion.CutCopyMaskFormat = System.Windows.Forms.MaskFormat.ExcludePromptAndLiterals
         Me.txbRecConfirmacion.Font = New System.Drawing.Font("Lucida Sans Unicode", 14.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txbRecConfirmacion.ForeColor = System.Drawing.SystemColors.WindowText
         Me.txbRecConfirmacion.HidePromptOnLeave = True
         Me.txbRecConfirmacion.InsertKeyMode = System.Windows.Forms.InsertKeyMode.Insert
         Me.txbRecConfirmacion.Location = New System.Drawing.Point(231, 229)
@@ -240,6 +242,7 @@ Partial Class form_Recarga
         Me.txbRecTelefono.AllowPromptAsInput = False
         Me.txbRecTelefono.CutCopyMaskFormat = System.Windows.Forms.MaskFormat.ExcludePromptAndLiterals
         Me.txbRecTelefono.Font = New System.Drawing.Font("Lucida Sans Unicode", 14.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txbRecTelefono.ForeColor = System.Drawing.SystemColors.WindowText
         Me.txbRecTelefono.HidePromptOnLeave = True
         Me.txbRecTelefono.InsertKeyMode = System.Windows.Forms.InsertKeyMode.Overwrite
         Me.txbRecTelefono.Location = New System.Drawing.Point(231, 186)
