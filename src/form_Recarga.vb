@@ -601,9 +601,8 @@ Public Class form_Recarga
             cbxRecMonto.Font = New Font(cbxFont.Name, 14)
             cbxRecMonto.Left = 387
             cbxRecMonto.Width = 111
-            ' A drop-down width below the control's width leaves the list at the combo's own
-            ' width.
-            cbxRecMonto.DropDownWidth = 1
+            ' The list opens at the combo's own width.
+            cbxRecMonto.DropDownWidth = cbxRecMonto.Width
             lblRecMonto.Left = 296
             lblSigno.Left = 366
         End If
