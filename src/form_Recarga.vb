@@ -238,6 +238,10 @@ Public Class form_Recarga
             ' Clearing both boxes fires their TextChanged handlers, which reset the flags and
             ' disable Recargar until a new number is entered twice.
             txbRecConfirmacion.Clear()
+            ' Recargar, now disabled, had the focus; the phone box takes it for the next number,
+            ' with the caret at its start, as a click on it leaves it.
+            txbRecTelefono.Focus()
+            txbRecTelefono.Select(0, 0)
         End If
 
     End Sub

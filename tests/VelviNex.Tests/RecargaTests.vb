@@ -154,6 +154,7 @@ Public Class RecargaTests
                  Dim venta = Cuenta("vendedor").Elements("Venta").Last()
                  Assert.Equal({telefono, "Iusacell", "50"}, {venta.Attribute("Telefono").Value, venta.Attribute("Carrier").Value, venta.Attribute("Monto").Value})
                  Assert.Equal("", Recarga().txbRecTelefono.Text)
+                 Assert.Same(Recarga().txbRecTelefono, Recarga().ActiveControl)
              End Sub)
     End Sub
 
