@@ -238,10 +238,12 @@ Public Class form_Recarga
             ' Clearing both boxes fires their TextChanged handlers, which reset the flags and
             ' disable Recargar until a new number is entered twice.
             txbRecConfirmacion.Clear()
-            ' Recargar, now disabled, had the focus; the phone box takes it for the next number,
-            ' with the caret at its start, as a click on it leaves it.
+            ' Recargar, now disabled, had the focus; the phone box takes it for the next number.
+            ' Both boxes get the caret at their start, as a click on them leaves it, since Clear()
+            ' leaves it at the end of the mask, where no digit can be typed.
             txbRecTelefono.Focus()
             txbRecTelefono.Select(0, 0)
+            txbRecConfirmacion.Select(0, 0)
         End If
 
     End Sub

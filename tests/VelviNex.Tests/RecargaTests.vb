@@ -144,6 +144,7 @@ Public Class RecargaTests
                  Entrar("vendedor", "1234")
                  Dim telefono = NumeroNuevo()
                  Elegir(2, 3, telefono, telefono)
+                 Recarga().txbRecConfirmacion.Select(12, 0) ' where typing the number leaves the caret
                  Dim antes = Saldo("vendedor")
                  Dim vistos = Dialogos(Sub() Recarga().btnRecRecargar.PerformClick(), DialogResult.No)
                  Assert.Single(vistos)
@@ -155,6 +156,7 @@ Public Class RecargaTests
                  Assert.Equal({telefono, "Iusacell", "50"}, {venta.Attribute("Telefono").Value, venta.Attribute("Carrier").Value, venta.Attribute("Monto").Value})
                  Assert.Equal("", Recarga().txbRecTelefono.Text)
                  Assert.Same(Recarga().txbRecTelefono, Recarga().ActiveControl)
+                 Assert.Equal(0, Recarga().txbRecConfirmacion.SelectionStart)
              End Sub)
     End Sub
 
