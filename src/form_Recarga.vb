@@ -268,7 +268,7 @@ Public Class form_Recarga
             Dim RecargaWS As New WebService.ApplicationServicesPortTypeClient
 
             'obtener respuesta y cargar XML
-            Dim response As String = RecargaWS.getSaldo("<Recarga><Usuario>" & user & "</Usuario><Passwd>" & pass & "</Passwd></Recarga>")
+            Dim response As String = RecargaWS.getSaldo("<Recarga><Usuario>" & System.Security.SecurityElement.Escape(user) & "</Usuario><Passwd>" & System.Security.SecurityElement.Escape(pass) & "</Passwd></Recarga>")
             Dim vResponse As XElement = XElement.Parse(response)
 
 
@@ -350,7 +350,7 @@ Public Class form_Recarga
         'XML y WebService Recarga
         Dim RecargaWS As New WebService.ApplicationServicesPortTypeClient
         Try
-            response = RecargaWS.RecargaEWSandroid("<Recarga><Usuario>" & user & "</Usuario><Passwd>" & pass & "</Passwd><Telefono>" & telefono & "</Telefono><Carrier>" & carrier & "</Carrier><Monto>" & monto & "</Monto></Recarga>")
+            response = RecargaWS.RecargaEWSandroid("<Recarga><Usuario>" & System.Security.SecurityElement.Escape(user) & "</Usuario><Passwd>" & System.Security.SecurityElement.Escape(pass) & "</Passwd><Telefono>" & telefono & "</Telefono><Carrier>" & carrier & "</Carrier><Monto>" & monto & "</Monto></Recarga>")
         Catch ex As Exception
             MessageBox.Show(erConexion, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
@@ -416,7 +416,7 @@ Public Class form_Recarga
         'XML y WebService Recarga
         Dim RecargaWS As New WebService.ApplicationServicesPortTypeClient
         Try
-            response = RecargaWS.RecargaEWSandroid("<Recarga><Usuario>" & user & "</Usuario><Passwd>" & pass & "</Passwd><Telefono>" & telefono & "</Telefono><Carrier>" & carrier & "</Carrier><Monto>" & monto & "</Monto><Codigo>" & codigo & "</Codigo></Recarga>")
+            response = RecargaWS.RecargaEWSandroid("<Recarga><Usuario>" & System.Security.SecurityElement.Escape(user) & "</Usuario><Passwd>" & System.Security.SecurityElement.Escape(pass) & "</Passwd><Telefono>" & telefono & "</Telefono><Carrier>" & carrier & "</Carrier><Monto>" & monto & "</Monto><Codigo>" & codigo & "</Codigo></Recarga>")
         Catch ex As Exception
             MessageBox.Show(erConexion, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
@@ -551,7 +551,7 @@ Public Class form_Recarga
             ' The service receives the date as yyyy-MM-dd; the picker's time of day is dropped.
             Dim YearMonthDay = fechaLong.ToString("yyyy-MM-dd")
 
-            Dim response As String = recargaWs.getVenta("<Recarga><Usuario>" & vgUser & "</Usuario><Passwd>" & vgPass & "</Passwd><Fecha>" & YearMonthDay & "</Fecha><Hora>" & hora & "</Hora><Numero>" & numero & "</Numero></Recarga>")
+            Dim response As String = recargaWs.getVenta("<Recarga><Usuario>" & System.Security.SecurityElement.Escape(vgUser) & "</Usuario><Passwd>" & System.Security.SecurityElement.Escape(vgPass) & "</Passwd><Fecha>" & YearMonthDay & "</Fecha><Hora>" & hora & "</Hora><Numero>" & numero & "</Numero></Recarga>")
 
             Dim sr As New StringReader(response)
             Dim ds As New DataSet

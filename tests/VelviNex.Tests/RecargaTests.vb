@@ -123,6 +123,11 @@ Public Class RecargaTests
                  login.txbContrasena.Text = "1234"
                  login.btnEntrar.PerformClick()
                  Assert.Equal(Saldo("vendedor"), Decimal.Parse(Recarga().txbSaldo.Text, Globalization.CultureInfo.InvariantCulture))
+
+                 ' "&" and "<" in a password reach the service as written.
+                 RecargaServer.Servidor.Cuentas.Add(<Cuenta Usuario="caja" Passwd="a&amp;b&lt;c" Saldo="100.00"/>)
+                 Entrar("caja", "a&b<c")
+                 Assert.Equal("100.00", Recarga().txbSaldo.Text)
              End Sub)
     End Sub
 
