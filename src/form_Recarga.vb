@@ -625,8 +625,10 @@ Public Class form_Recarga
         If e.ColumnIndex = 5 AndAlso e.RowIndex >= 0 Then
             e.Paint(e.CellBounds, DataGridViewPaintParts.All)
 
-            Dim img As Bitmap = My.Resources.printer
-            Dim ico As System.Drawing.Icon = System.Drawing.Icon.FromHandle(img.GetHicon())
+            ' The bitmap and its icon handle are made on the first paint and kept for every later
+            ' cell.
+            Static img As Bitmap = My.Resources.printer
+            Static ico As System.Drawing.Icon = System.Drawing.Icon.FromHandle(img.GetHicon())
 
             Dim x As Integer = e.CellBounds.Left + 3
             Dim y As Integer = e.CellBounds.Top + 3
