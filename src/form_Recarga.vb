@@ -532,6 +532,7 @@ Public Class form_Recarga
         Catch ex As Exception
             MessageBox.Show("Error al abrir ticket, asegúrese de tener Adobe Reader instalado", "Adobe Reader requerido", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
+        ventana.Dispose()
 
     End Sub
 
