@@ -470,12 +470,10 @@ Public Class form_Recarga
         ' On Linux PDFsharp finds no font by itself; the package's fallback resolver is set once.
         If PdfSharp.Fonts.GlobalFontSettings.FallbackFontResolver Is Nothing Then PdfSharp.Fonts.GlobalFontSettings.FallbackFontResolver = New PdfSharp.Snippets.Font.FailsafeFontResolver()
 
-        ' The names do not give the sizes: font11b and font9 are 14 point, font11a is 11 bold, and
-        ' font10r is 9 regular.
-        Dim font11b As New XFont("Lucida Sans Console", 14, XFontStyleEx.Bold)
-        Dim font11a As New XFont("Lucida Sans Console", 11, XFontStyleEx.Bold)
-        Dim font9 As New XFont("Lucida Sans Console", 14, XFontStyleEx.Regular)
-        Dim font10r As New XFont("Lucida Sans Console", 9, XFontStyleEx.Regular)
+        Dim font14b As New XFont("Lucida Sans Console", 14, XFontStyleEx.Bold)
+        Dim font11b As New XFont("Lucida Sans Console", 11, XFontStyleEx.Bold)
+        Dim font14r As New XFont("Lucida Sans Console", 14, XFontStyleEx.Regular)
+        Dim font9r As New XFont("Lucida Sans Console", 9, XFontStyleEx.Regular)
         Dim tf As New XTextFormatter(gfx)
         Dim logo As XImage
 
@@ -505,18 +503,18 @@ Public Class form_Recarga
         ' The 50x50 logo is centred in a 185-point strip at the top: x = (185 - 50) / 2 = 67.5, y
         ' = 0.
         gfx.DrawImage(logo, (185 - imageWidth) / 2.0, (50 - imageHeight) / 2.0, imageWidth, imageHeight)
-        tf.DrawString(":: DRANOVIK ::", font11a, XBrushes.Black, rect1, XStringFormats.TopLeft)
+        tf.DrawString(":: DRANOVIK ::", font11b, XBrushes.Black, rect1, XStringFormats.TopLeft)
 
-        tf.DrawString("Recarga " & compania, font9, XBrushes.Black, rect2, XStringFormats.TopLeft)
-        tf.DrawString("Monto: $" & monto, font9, XBrushes.Black, rect3, XStringFormats.TopLeft)
-        tf.DrawString("Teléfono: " & telefono, font9, XBrushes.Black, rect4, XStringFormats.TopLeft)
-        tf.DrawString("Autorización: " & autorizacion, font9, XBrushes.Black, rect5, XStringFormats.TopLeft)
+        tf.DrawString("Recarga " & compania, font14r, XBrushes.Black, rect2, XStringFormats.TopLeft)
+        tf.DrawString("Monto: $" & monto, font14r, XBrushes.Black, rect3, XStringFormats.TopLeft)
+        tf.DrawString("Teléfono: " & telefono, font14r, XBrushes.Black, rect4, XStringFormats.TopLeft)
+        tf.DrawString("Autorización: " & autorizacion, font14r, XBrushes.Black, rect5, XStringFormats.TopLeft)
         'Paquetes
-        tf.DrawString(paquete, font10r, XBrushes.Black, rect6, XStringFormats.TopLeft)
+        tf.DrawString(paquete, font9r, XBrushes.Black, rect6, XStringFormats.TopLeft)
 
-        tf.DrawString(mensaje, font11b, XBrushes.Green, rect7, XStringFormats.TopLeft)
+        tf.DrawString(mensaje, font14b, XBrushes.Green, rect7, XStringFormats.TopLeft)
 
-        tf.DrawString(tiempo, font9, XBrushes.Black, rect8, XStringFormats.TopLeft)
+        tf.DrawString(tiempo, font14r, XBrushes.Black, rect8, XStringFormats.TopLeft)
 
         ' The path is relative to the current working directory, and each ticket replaces the
         ' previous tmp/ticket.pdf.
