@@ -16,10 +16,10 @@ Public Class form_Recarga
     ''' </summary>
     Dim dtMontos As New DataTable
     ''' <summary>
-    ''' val1 means the phone has 10 digits; val2 means the confirmation has 10 digits and equals the
-    ''' phone. Recargar is enabled only while both are true.
+    ''' telefonoCompleto means the phone has 10 digits; confirmacionValida means the confirmation
+    ''' has 10 digits and equals the phone. Recargar is enabled only while both are true.
     ''' </summary>
-    Dim val1, val2 As Boolean
+    Dim telefonoCompleto, confirmacionValida As Boolean
     ''' <summary>
     ''' Set by _obtenerSaldo after a successful balance query and used by every service request.
     ''' </summary>
@@ -777,12 +777,12 @@ Public Class form_Recarga
             ' Under Mono, Text gives the displayed text, literals included, while TextChanged runs,
             ' so both handlers read the mask's own state.
             If txbRecTelefono.MaskCompleted Then
-                val1 = True
+                telefonoCompleto = True
             Else
-                val1 = False
+                telefonoCompleto = False
             End If
 
-            If val1 = True And val2 = True Then
+            If telefonoCompleto = True And confirmacionValida = True Then
                 btnRecRecargar.Enabled = True
                 btnRecRecargar.ForeColor = Color.Black
             Else
@@ -794,19 +794,19 @@ Public Class form_Recarga
     End Sub
 
     ''' <summary>
-    ''' val2 is recomputed only when the confirmation changes, so editing the phone afterwards
-    ''' leaves val2 as it was. _validarCampos compares both numbers again on click, and that is what
-    ''' catches this case.
+    ''' confirmacionValida is recomputed only when the confirmation changes, so editing the phone
+    ''' afterwards leaves confirmacionValida as it was. _validarCampos compares both numbers again on
+    ''' click, and that is what catches this case.
     ''' </summary>
     Private Sub txbRecConfirmacion_TextChanged(sender As Object, e As EventArgs) Handles txbRecConfirmacion.TextChanged
         Try
             If txbRecConfirmacion.MaskCompleted And txbRecConfirmacion.MaskedTextProvider.ToString(False, False) = txbRecTelefono.MaskedTextProvider.ToString(False, False) Then
-                val2 = True
+                confirmacionValida = True
             Else
-                val2 = False
+                confirmacionValida = False
             End If
 
-            If val1 = True And val2 = True Then
+            If telefonoCompleto = True And confirmacionValida = True Then
                 btnRecRecargar.Enabled = True
                 btnRecRecargar.ForeColor = Color.Black
             Else
