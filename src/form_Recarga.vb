@@ -823,17 +823,17 @@ Public Class form_Recarga
         _obtenerSaldo(vgUser, vgPass)
     End Sub
 
-    Private Sub txbRecTelefono_Click(sender As Object, e As EventArgs) Handles txbRecTelefono.MouseUp
-        ' Wired to MouseUp despite the name. Moving the caret to the start makes digits fill the
-        ' mask from the first position wherever the box was clicked.
+    Private Sub txbRecTelefono_MouseUp(sender As Object, e As EventArgs) Handles txbRecTelefono.MouseUp
+        ' Moving the caret to the start makes digits fill the mask from the first position wherever
+        ' the box was clicked.
         txbRecTelefono.Select(0, 0)
     End Sub
 
-    Private Sub txbRecConfirmacion_Click(sender As Object, e As EventArgs) Handles txbRecConfirmacion.MouseUp
+    Private Sub txbRecConfirmacion_MouseUp(sender As Object, e As EventArgs) Handles txbRecConfirmacion.MouseUp
         txbRecConfirmacion.Select(0, 0)
     End Sub
 
-    Private Sub txbVenDN_Click(sender As Object, e As EventArgs) Handles txbVenDN.MouseUp
+    Private Sub txbVenDN_MouseUp(sender As Object, e As EventArgs) Handles txbVenDN.MouseUp
         txbVenDN.Select(0, 0)
     End Sub
 
