@@ -26,7 +26,6 @@ Public Class form_Recarga
     Dim vgUser, vgPass As String
     Dim dtMontosSeleccionados As DataTable
     Dim cbxFont As Font
-    Shared vResponse As XElement
     Shared erConexion As String = "Hubo un error al conectar al servidor, verifique su conexión a internet o contacte a su proveedor de recargas."
 
 #Region "Funciones"
@@ -38,7 +37,6 @@ Public Class form_Recarga
         dtpVenFecha.Value = DateTime.Now()
         ' Unchecked at start, so the first query sends an empty time.
         dtpVenHora.Checked = False
-        dtpVenHora.Value.ToString("H:mm")
         dtpVenHora.Format = DateTimePickerFormat.Custom
         dtpVenHora.CustomFormat = "HH:mm"
 
@@ -291,8 +289,6 @@ Public Class form_Recarga
 
     ' Validar Campos
     Private Function _validarCampos()
-        Dim bool As Boolean = True
-
         ' Text excludes prompt and literals, so a full "555-123-4567" reads as "5551234567", ten
         ' characters; anything shorter is incomplete.
         If txbRecTelefono.Text.Length < 10 Or txbRecConfirmacion.Text.Length < 10 Then
@@ -303,7 +299,7 @@ Public Class form_Recarga
             Return False
         End If
 
-        Return bool
+        Return True
     End Function
 
     ' Obtener Montos
@@ -748,8 +744,6 @@ Public Class form_Recarga
         Dim sText As String
         Dim iX, iY As Integer
         Dim MeasuredX As SizeF
-
-        Dim b As New SolidBrush(Color.GreenYellow)
         Dim ctl As TabControl
 
         ctl = CType(sender, TabControl)
