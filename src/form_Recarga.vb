@@ -743,19 +743,19 @@ Public Class form_Recarga
         Dim g As Graphics
         Dim sText As String
         Dim iX, iY As Integer
-        Dim MeasuredX As SizeF
+        Dim textSize As SizeF
         Dim ctl As TabControl
 
         ctl = CType(sender, TabControl)
         g = e.Graphics
         sText = ctl.TabPages(e.Index).Text
         'get the size of text
-        MeasuredX = g.MeasureString(sText, ctl.Font)
+        textSize = g.MeasureString(sText, ctl.Font)
 
         iX = e.Bounds.Left + 6
         ' Centred vertically: with a 115-pixel tab and 27-pixel text, the text starts 44 pixels
         ' below the top.
-        iY = CInt(e.Bounds.Top + (e.Bounds.Height - MeasuredX.Height) / 2)
+        iY = CInt(e.Bounds.Top + (e.Bounds.Height - textSize.Height) / 2)
         g.DrawString(sText, ctl.Font, Brushes.Black, iX, iY)
     End Sub
 
